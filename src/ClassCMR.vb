@@ -82,9 +82,7 @@ Public Class ClassCMR
                     End Try
                     ' read field DeleteConverted
                     Try
-                        If reader.GetValue(10) = 1 Then
-                            CMR_Parameter.bDeleteConverted = True
-                        End If
+                        CMR_Parameter.bDeleteConverted = (reader.GetValue(10) = 1)
                     Catch ex2 As Exception
                     End Try
                 End If

@@ -31,10 +31,9 @@ Partial Public Class FormMain
         Me.Cursor = Cursors.WaitCursor
 
         ' get settings -> start initialising application
-        CMR_Parameter.strAppPath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
-        ' CodeBase is a file URI, and GetDirectoryName leaves it starting with "file:\". Stripping
-        ' that prefix turns "file:\C:\App" into "C:\App", which the resource paths build on.
-        CMR_Parameter.strAppPath = CMR_Parameter.strAppPath.Replace("file:\", "")
+        ' CodeBase is a file URI. Its local path gives the exe's folder, such as "C:\App", which the
+        ' resource paths build on.
+        CMR_Parameter.strAppPath = System.IO.Path.GetDirectoryName(New Uri(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase).LocalPath)
 
         ' Must run before any get_string call below, because it loads the string resources. It
         ' also sets bLicenceMode, which is checked further down.
