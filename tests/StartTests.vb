@@ -29,7 +29,7 @@ Public Class StartTests
         ClassCMR.SaveConfig("SYS_StartDate", Now.AddDays(-21).ToShortDateString())
         Using main As FormMain = OpenMain()
             WaitFor(Function() Shown("Die Demoversion ist abgelaufen."), 5)
-            Assert.Equal("Demoversion abgelaufen", FormMain.lbModus.Text)
+            Assert.Equal("Demo abgelaufen", FormMain.lbModus.Text)
             Messages.Clear()
             Click(main, "btnStart")
             WaitFor(Function() Shown("Die Demoversion ist abgelaufen."), 5)
