@@ -15,8 +15,7 @@ Public Class DailyJobTests
             WaitFor(Function() File.Exists(Path.Combine(Dest, "Show.mpg")), 90)
             WaitFor(Function() FormMain.lbNextRun.Text = dStart.AddHours(2).ToShortTimeString(), 10)
             WaitFor(Function() Not CMR_Parameter.bThreadConvertingIsRunning, 30)
-            Click(main, "btnStop")
-            WaitFor(Function() Not CMR_Parameter.bThreadIsRunning, 10)
+            PressStop(main)
         End Using
         Assert.Equal(Now.ToShortDateString(), Query("select R_ConvertDate from R_Records").Single())
     End Sub
@@ -27,10 +26,9 @@ Public Class DailyJobTests
         Using main As FormMain = OpenMain()
             Click(main, "btnStart")
             WaitFor(Function() FormMain.lbNextRun.Text = "01:00", 10)
-            Click(main, "btnStop")
-            WaitFor(Function() Not CMR_Parameter.bThreadIsRunning, 10)
-            WaitFor(Function() FormMain.lbNextRun.Text = "", 5)
-            Assert.Equal("gestoppt", FormMain.lbStatus.Text)
+            PressStop(main)
+            WaitFor(Function() FormMain.lbStatus.Text = "gestoppt", 5)
+            Assert.Equal("", FormMain.lbNextRun.Text)
         End Using
     End Sub
 

@@ -49,9 +49,7 @@ Public Class StartTests
             Click(main, "btnStart")
             Assert.False(CMR_Parameter.bErrorConfig)
             Assert.Equal("läuft", FormMain.lbStatus.Text)
-            WaitFor(Function() CMR_Parameter.bThreadIsRunning, 10)
-            Click(main, "btnStop")
-            WaitFor(Function() Not CMR_Parameter.bThreadIsRunning, 10)
+            PressStop(main)
         End Using
     End Sub
 

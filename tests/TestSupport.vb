@@ -96,6 +96,18 @@ Public Module TestSupport
         CType(window.Controls(strButton), Button).PerformClick()
     End Sub
 
+    ''' <summary>
+    ''' Presses Stop once the job thread sleeps: ThreadConvertJob catches Stop's interrupt only there,
+    ''' and one that meets it while it sets a label ends the test run.
+    ''' </summary>
+    Public Sub PressStop(ByVal main As FormMain)
+        WaitFor(Function() trdConvertJob.ThreadState = Threading.ThreadState.WaitSleepJoin, 10)
+        ' A thread that waits for the display's lock looks the same; without the windows working it gets it at once.
+        Threading.Thread.Sleep(300)
+        Click(main, "btnStop")
+        WaitFor(Function() Not CMR_Parameter.bThreadIsRunning, 10)
+    End Sub
+
     ''' <summary>Lets the windows work until done gives True, for at most the given seconds.</summary>
     Public Sub WaitFor(ByVal done As Func(Of Boolean), ByVal nSeconds As Integer)
         Dim dEnd As Date = Date.Now.AddSeconds(nSeconds)
