@@ -10,6 +10,7 @@ Public Class ClassCMR
     Public Shared Function StartProgram(ByVal strProgPath As String, ByVal strFileSource As String, ByVal strFileDest As String) As Boolean
         Dim sCommand As String = "/if=" & Chr(34) & strFileSource & Chr(34) & " /of=" & Chr(34) & strFileDest & Chr(34) & " /act=dvrmstompg"
         pProcess = Process.Start(strProgPath, sCommand)
+        Return pProcess IsNot Nothing
     End Function
 
     ' get Recordstodo
@@ -28,6 +29,11 @@ Public Class ClassCMR
         CMR_Parameter.nRecordCount = 0
         While mhasrows
             If reader.GetString(2) = "01.01.1950" Then
+                ' The lists grow by one slot once their 101 are full.
+                If CMR_Parameter.nRecordCount > UBound(CMR_Parameter.saMyRecords) Then
+                    ReDim Preserve CMR_Parameter.saMyRecords(CMR_Parameter.nRecordCount)
+                    ReDim Preserve CMR_Parameter.saMyRecordsSize(CMR_Parameter.nRecordCount)
+                End If
                 CMR_Parameter.saMyRecords(CMR_Parameter.nRecordCount) = reader.GetString(1)
                 CMR_Parameter.saMyRecordsSize(CMR_Parameter.nRecordCount) = reader.GetValue(3)
                 CMR_Parameter.nRecordCount = CMR_Parameter.nRecordCount + 1
@@ -138,7 +144,7 @@ Public Class ClassCMR
             cmd.ExecuteNonQuery()
             con.Close()
         Catch ex As Exception
-
+            MessageBox.Show(get_string("ERR_DBCON"))
         End Try
     End Sub
 

@@ -171,6 +171,8 @@ Partial Public Class FormMain
                 ClassCMR.GetSystemVars()
                 ClassCMR.AddNewRecords()
                 ClassCMR.GetRecords()
+                ' Stop clears this flag to end a conversion after its file; a new one may run again.
+                CMR_Parameter.bRunEndless = True
                 ThreadMySingleJob()
             End If
         Else

@@ -103,9 +103,8 @@ Public Module ModuleDeclare
             'save resource handle as public shared
             resources = ResourceManager.CreateFileBasedResourceManager(strResourcename2, "", Nothing)
 
-            ' The managers read their files only on the first lookup. A missing file shows up
-            ' there, where get_string returns an empty string.
-            bReturn = True
+            ' The managers read their files only on the first lookup: a missing file, reported
+            ' above, shows up there, where get_string returns an empty string.
         Catch ex As Exception
             If CMR_Parameter.strLanguage = "EN" Then
                 MessageBox.Show("Error reading CMRStringsE.resources konnte nicht geladen werden!")

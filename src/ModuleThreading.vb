@@ -58,11 +58,15 @@ Module ModuleThreading
             ' The job only runs if the wake-up falls in the same minute as the run time. After an
             ' interrupt or an early wake, the loop just works out the wait again.
             If DateTime.Now.ToShortTimeString = CMR_Parameter.dNextRun.ToShortTimeString Then
-                ClassCMR.AddNewRecords()
-                ClassCMR.GetRecords()
-                ' Conversion runs on its own thread, so scheduling carries on without waiting for
-                ' it.
-                Call ThreadMySingleJob()
+                ' A run that falls while a conversion is still busy is skipped, as the convert
+                ' button is: both threads would share the file fields and the record list.
+                If CMR_Parameter.bThreadConvertingIsRunning = False Then
+                    ClassCMR.AddNewRecords()
+                    ClassCMR.GetRecords()
+                    ' Conversion runs on its own thread, so scheduling carries on without waiting
+                    ' for it.
+                    Call ThreadMySingleJob()
+                End If
 
                 'add a day to next run Time
                 If CMR_Parameter.dNextRun.Hour + CMR_Parameter.nIntervall >= 24 Then
@@ -182,7 +186,7 @@ Module ModuleThreading
             Try
                 ' Write access is refused while the recording is still being written. Such a file
                 ' is left for a later run.
-                loFile = SourceFile.OpenWrite()
+                loFile = SourceFile.Open(System.IO.FileMode.Open, System.IO.FileAccess.Write)
                 loFile.Close()
                 bNotReady = False
             Catch ex As Exception

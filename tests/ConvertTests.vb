@@ -11,6 +11,8 @@ Public Class ConvertTests
         Dim strFirst As String = Record("Show A")
         Dim strSecond As String = Record("ShowB")
         Using main As FormMain = OpenMain()
+            ' A stop of the daily job ends the conversion of that time only.
+            Click(main, "btnStop")
             Click(main, "btnConvert")
             WaitFor(Function() CMR_Parameter.bThreadConvertingIsRunning, 10)
             Click(main, "btnConvert")
@@ -40,6 +42,20 @@ Public Class ConvertTests
         Assert.True(File.Exists(strDone))
         Assert.False(File.Exists(strNew))
         Assert.True(File.Exists(Path.Combine(Dest, "New.mpg")))
+    End Sub
+
+    <Fact>
+    Public Sub ConvertListsMoreThanAHundredRecordings()
+        NewDatabase()
+        For i As Integer = 1 To 102
+            File.WriteAllText(Path.Combine(Source, i & ".dvr-ms"), "")
+            File.WriteAllText(Path.Combine(Dest, i & ".mpg"), "")
+        Next
+        Using main As FormMain = OpenMain()
+            Click(main, "btnConvert")
+            WaitFor(Function() Not CMR_Parameter.bThreadConvertingIsRunning, 10)
+        End Using
+        Assert.Equal(102, CMR_Parameter.nRecordCount)
     End Sub
 
 End Class

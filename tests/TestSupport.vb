@@ -105,7 +105,7 @@ Public Module TestSupport
         ' A thread that waits for the display's lock looks the same; without the windows working it gets it at once.
         Threading.Thread.Sleep(300)
         Click(main, "btnStop")
-        WaitFor(Function() Not CMR_Parameter.bThreadIsRunning, 10)
+        WaitFor(Function() Not trdConvertJob.IsAlive, 10)
     End Sub
 
     ''' <summary>Lets the windows work until done gives True, for at most the given seconds.</summary>
