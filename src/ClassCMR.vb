@@ -184,11 +184,9 @@ Public Class ClassCMR
         Dim con2 As New OleDbConnection
         Dim cmd As New OleDbCommand
         Dim cmd2 As New OleDbCommand
-        Dim liFilePos As Integer = 0
         Dim fi As System.IO.FileInfo
-        Dim fs As Long = New Long
+        Dim fs As Long
         Dim reader As OleDbDataReader=Nothing
-        Dim mhasrows As Boolean
         Dim strFilename As String
 
         ' Get Files
@@ -246,7 +244,7 @@ Public Class ClassCMR
                 con.Open()
                 cmd.Connection = con
                 If (strAttribute = "SYS_Intervall") Or (strAttribute = "SYS_DeleteConverted") Then
-                    cmd.CommandText = "update SYS_System set " & strAttribute & "=" & CType(CInt(strValue), Integer)
+                    cmd.CommandText = "update SYS_System set " & strAttribute & "=" & CInt(strValue)
                 Else
                     cmd.CommandText = "update SYS_System set " & strAttribute & "=?"
                     cmd.Parameters.AddWithValue("@Value", strValue)

@@ -120,8 +120,6 @@ Partial Public Class FormMain
 #Region "Button's"
 
     Private Sub btnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.Click
-        Dim i As Integer = 0
-
         ' Change Cursor
         Me.Cursor = Cursors.WaitCursor
 
@@ -205,20 +203,17 @@ Partial Public Class FormMain
     Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
         ' Chr(13) puts the registration text on its own line.
         MessageBox.Show(get_string("SYS_INFO") + Chr(13) + get_string("SYS_REGISTER"))
-        Dim p As New System.Diagnostics.Process
 
         ' open webbrowser
-        p = System.Diagnostics.Process.Start(get_string("LB_MODUS_HREF"), "")
+        System.Diagnostics.Process.Start(get_string("LB_MODUS_HREF"), "")
     End Sub
 
     ''' <summary>
     ''' Must be Shared because lbModus is a Shared WithEvents field.
     ''' </summary>
     Public Shared Sub lbModus_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lbModus.Click
-        Dim p As New System.Diagnostics.Process
-
         ' open webbrowser
-        p = System.Diagnostics.Process.Start(get_string("LB_MODUS_HREF"), "")
+        System.Diagnostics.Process.Start(get_string("LB_MODUS_HREF"), "")
     End Sub
 
 End Class

@@ -130,7 +130,6 @@ Module ModuleThreading
         Dim sConnectionString As String = "Provider=Microsoft.Jet.OLEDB.4.0;" _
             & "Data Source=" & CMR_Parameter.strAppPath & "\MyRecords.mdb"
         Dim i As Integer = 0
-        Dim lFiles As Integer = 0
         Dim bEnough As Boolean
         Dim SourceFile As System.IO.FileInfo
         Dim DestFile As System.IO.FileInfo
@@ -221,7 +220,7 @@ Module ModuleThreading
                     oComm.Parameters.Clear()
                     ' OleDb binds "?" parameters by their order, not their names, so the add order
                     ' must match the SQL.
-                    oComm.Parameters.Add(New System.Data.OleDb.OleDbParameter("@ConvertDate", Date.Now.ToShortDateString.ToString))
+                    oComm.Parameters.Add(New System.Data.OleDb.OleDbParameter("@ConvertDate", Date.Now.ToShortDateString))
                     oComm.Parameters.Add(New System.Data.OleDb.OleDbParameter("@Filename", CMR_Parameter.strSourceFile))
                     oComm.ExecuteNonQuery()
                     oConn.Close()
