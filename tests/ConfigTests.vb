@@ -1,4 +1,4 @@
-' Jobs 5 to 8: the settings window, opened from the main window.
+' The settings window, opened from the main window.
 Public Class ConfigTests
 
     <Fact>

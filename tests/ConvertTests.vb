@@ -1,4 +1,4 @@
-' Job 2: Convert now.
+' Convert now: the convert button.
 Public Class ConvertTests
 
     Private Shared Function ConvertDates() As List(Of String)

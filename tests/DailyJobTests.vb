@@ -1,4 +1,4 @@
-' Jobs 3 and 4: the daily job's start and stop.
+' The daily job's start and stop.
 Public Class DailyJobTests
 
     <Fact>

@@ -1,4 +1,4 @@
-' Job 1: the start of the program, its languages and its 20-day demo.
+' The start of the program, its languages and its 20-day demo.
 Public Class StartTests
 
     <Fact>
